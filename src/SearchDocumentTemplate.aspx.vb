@@ -148,7 +148,7 @@ Partial Class Inventory_SearchDocumentTemplate
 
 
         If Not Page.IsPostBack Then
-            Call ShopInfo()
+            If checkConHQ Then Call ShopInfo()
             If isFromAddReduceDoc = 1 Then
                 tbAddReduceDoc.Style.Add("display", "")
                 LoadAddReduceTypeIntoCombo(langID)
