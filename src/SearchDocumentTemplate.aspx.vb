@@ -185,7 +185,7 @@ Partial Class Inventory_SearchDocumentTemplate
             ListLangData = ListLangInfo(10014, 1, -1, langID, strAppPath)
 
             btnsearchdoc.Text = ListLangData(1).Lang
-            ListLangData = ListLangInfo(10014, 2, -1, Request.QueryString("LangID"), strAppPath)
+            ListLangData = ListLangInfo(10014, 2, -1, langID, strAppPath)
 
             lh3.Text = ListLangData(1).Lang
             lh1.Text = ListLangData(2).Lang
