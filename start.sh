@@ -10,7 +10,7 @@ pkill -f fastcgi-mono-server4 || true
 nginx -p "$data/nginx/" -c "$PWD/nginx.conf" -s stop 2> /dev/null || true
 mariadb-admin --socket="$data/mysql.sock" shutdown 2> /dev/null || true
 mkdir -p "$data/nginx"
-[ -d "$data/mysql" ] || mariadb-install-db --user=root --datadir="$data/mysql" > /dev/null
+[ -d "$data/mysql" ] || mariadb-install-db --user=root --datadir="$data/mysql" > /dev/null 2>&1
 setsid mariadbd --user=root --datadir="$data/mysql" --socket="$data/mysql.sock" --bind-address=127.0.0.1 --port=3306 \
   --skip-name-resolve --log-error="$data/mysql.err" > /dev/null 2>&1 < /dev/null &
 until mariadb-admin --socket="$data/mysql.sock" ping > /dev/null 2>&1; do sleep 1; done

@@ -1,0 +1,28 @@
+' Job 5: a branch opening a request document reads the templates from HQ
+Public Class HQTests
+
+    Const BranchRequest As String = "Action=5&RequestFormID=RequestDocument&LangID=2&StaffID=2&StaffRoleID=2&InvenID=2&DocumentTypeID="
+
+    <Fact>
+    Public Sub BranchReadsTheTemplatesOfAnOnlineRequestTypeFromHQAndOfAnOfflineOneFromTheDBNameSetting()
+        ' 17 works online: shop 1's record names inventory_hq; 1002 does not: DBName names this shop's database
+        Assert.Equal({"HQ-RQ-01", "HQ-RQ-02"}, New PageClient(BranchRequest & "17").Codes())
+        Assert.Equal({"TR-201"}, New PageClient(BranchRequest & "1002").Codes())
+    End Sub
+
+    <Fact>
+    Public Sub WhenHQCantBeReachedThePageSaysSoAndListsNothing()
+        Using objCnn As New MySqlConnection("Server=127.0.0.1;Database=inventory;Uid=inventory;Pwd=inventory")
+            objCnn.Open()
+            Call New MySqlCommand("UPDATE shopconnection SET DatabaseName = 'no_such_db' WHERE ShopID = 1", objCnn).ExecuteNonQuery()
+            Try
+                Dim page As New PageClient(BranchRequest & "17")
+                Assert.Contains("no_such_db", page.Text("msgError"))
+                Assert.Equal("Found 0  record(s) ", page.Text("resultRecord"))
+            Finally
+                Call New MySqlCommand("UPDATE shopconnection SET DatabaseName = 'inventory_hq' WHERE ShopID = 1", objCnn).ExecuteNonQuery()
+            End Try
+        End Using
+    End Sub
+
+End Class
