@@ -13,7 +13,7 @@ mkdir -p "$data/nginx"
 [ -d "$data/mysql" ] || mariadb-install-db --user=root --datadir="$data/mysql" > /dev/null 2>&1
 setsid mariadbd --user=root --datadir="$data/mysql" --socket="$data/mysql.sock" --bind-address=127.0.0.1 --port=3306 \
   --skip-name-resolve --log-error="$data/mysql.err" > /dev/null 2>&1 < /dev/null &
-until mariadb-admin --socket="$data/mysql.sock" ping > /dev/null 2>&1; do sleep 1; done
+mariadb-admin --socket="$data/mysql.sock" --wait=30 ping > /dev/null
 sql="mariadb --socket=$data/mysql.sock"
 for db in inventory inventory_hq; do
   $sql -e "DROP DATABASE IF EXISTS $db; CREATE DATABASE $db CHARACTER SET utf8mb4"
@@ -24,5 +24,5 @@ $sql -e "CREATE USER IF NOT EXISTS inventory@'127.0.0.1' IDENTIFIED BY 'inventor
 MONO_IOMAP=all setsid fastcgi-mono-server4 /applications=/:"$PWD/src" /socket=tcp:127.0.0.1:9000 > "$data/fastcgi.log" 2>&1 < /dev/null &
 nginx -p "$data/nginx/" -c "$PWD/nginx.conf"
 # the first request compiles the page
-until curl -sf -o /dev/null "http://127.0.0.1:8080/SearchDocumentTemplate.aspx?DocumentTypeID=0&LangID=1"; do sleep 1; done
+curl -sf -o /dev/null --retry 30 --retry-connrefused --retry-delay 1 "http://127.0.0.1:8080/SearchDocumentTemplate.aspx?DocumentTypeID=0&LangID=1"
 echo "serving http://127.0.0.1:8080/SearchDocumentTemplate.aspx"
