@@ -15,6 +15,8 @@ Public Class LanguageTests
                     {"Reduce Stock Document", "Add Stock Document"})
         AssertTexts(1, "ค้นหา", {"คลังสินค้า", "จากวันที่", "ถึงวันที่", "ประเภทเอกสาร", "ค้นหาเทมเพลทเอกสาร", "รหัสเทมเพลท", "ชื่อเทมเพลท", "สถานะ", "หมายเหตุ", "ใช้กับร้าน", "จากวันที่", "ถึงวันที่", "ประเภทเอกสาร", "เอกสาร"},
                     {"ใบปรับลดสต๊อก", "ใบปรับเพิ่มสต๊อก"})
+        ' without LangID, the page's default: Thai
+        Assert.Equal("รหัสเทมเพลท", New PageClient("DocumentTypeID=0&RequestFormID=DocumentTemplate").Text("lh1"))
     End Sub
 
     <Fact>
