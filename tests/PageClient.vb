@@ -34,15 +34,17 @@ Public Class PageClient
 
     ' The values, or the texts, of a list's items
     Public Function Options(ByVal id As String, Optional ByVal texts As Boolean = False) As String()
-        Dim list As String = Regex.Match(Html, "<select name=""" & id & """.*?</select>", RegexOptions.Singleline).Value
-        Return Regex.Matches(list, "value=""([^""]*)"">([^<]*)<").Cast(Of Match).Select(Function(m) m.Groups(If(texts, 2, 1)).Value).ToArray()
+        Return Regex.Matches(ListHtml(id), "value=""([^""]*)"">([^<]*)<").Cast(Of Match).Select(Function(m) m.Groups(If(texts, 2, 1)).Value).ToArray()
     End Function
 
     ' The selected item of a list, or its first as a browser takes it
     Public Function Selected(ByVal id As String) As String
-        Dim list As String = Regex.Match(Html, "<select name=""" & id & """.*?</select>", RegexOptions.Singleline).Value
-        Dim item As Match = Regex.Match(list, "selected=""selected"" value=""([^""]*)""")
+        Dim item As Match = Regex.Match(ListHtml(id), "selected=""selected"" value=""([^""]*)""")
         Return If(item.Success, item.Groups(1).Value, Options(id).FirstOrDefault())
+    End Function
+
+    Private Function ListHtml(ByVal id As String) As String
+        Return Regex.Match(Html, "<select name=""" & id & """.*?</select>", RegexOptions.Singleline).Value
     End Function
 
     ' The cells of the result rows, as text
