@@ -101,7 +101,7 @@ Partial Class Inventory_SearchDocumentTemplate
         End If
 
         If Request.QueryString("RequestDocumentTypeID") IsNot Nothing And IsNumeric(Request.QueryString("RequestDocumentTypeID")) Then
-            pms_url &= "&RequestDocumentTypeID=" & System.Web.HttpUtility.UrlEncode(Request.QueryString("DocumentTypeID"))
+            pms_url &= "&RequestDocumentTypeID=" & System.Web.HttpUtility.UrlEncode(Request.QueryString("RequestDocumentTypeID"))
         End If
 
         Call SetLanguage()
@@ -215,6 +215,7 @@ Partial Class Inventory_SearchDocumentTemplate
 
     Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Unload
         objCnn.Close()
+        objCnnHQ.Close()
 
     End Sub
 

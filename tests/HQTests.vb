@@ -11,6 +11,18 @@ Public Class HQTests
     End Sub
 
     <Fact>
+    Public Sub EachBranchRequestGivesItsHQConnectionBack()
+        For i As Integer = 1 To 3
+            Call New PageClient(BranchRequest & "17").Codes()
+        Next
+        Using objCnn As New MySqlConnection("Server=127.0.0.1;Database=inventory;Uid=inventory;Pwd=inventory")
+            objCnn.Open()
+            ' a closed connection waits in the pool for the next request; one left open stays beside it
+            Assert.InRange(CInt(New MySqlCommand("SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE DB = 'inventory_hq'", objCnn).ExecuteScalar()), 0, 1)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WhenHQCantBeReachedThePageSaysSoAndListsNothing()
         Using objCnn As New MySqlConnection("Server=127.0.0.1;Database=inventory;Uid=inventory;Pwd=inventory")
             objCnn.Open()
