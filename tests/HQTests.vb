@@ -2,6 +2,7 @@
 Public Class HQTests
 
     Const BranchRequest As String = "Action=5&RequestFormID=RequestDocument&LangID=2&StaffID=2&StaffRoleID=2&InvenID=2&DocumentTypeID="
+    Const ShopDatabase As String = "Server=127.0.0.1;Database=inventory;Uid=inventory;Pwd=inventory"
 
     <Fact>
     Public Sub BranchReadsTheTemplatesOfAnOnlineRequestTypeFromHQAndOfAnOfflineOneFromTheDBNameSetting()
@@ -15,7 +16,7 @@ Public Class HQTests
         For i As Integer = 1 To 3
             Call New PageClient(BranchRequest & "17").Codes()
         Next
-        Using objCnn As New MySqlConnection("Server=127.0.0.1;Database=inventory;Uid=inventory;Pwd=inventory")
+        Using objCnn As New MySqlConnection(ShopDatabase)
             objCnn.Open()
             ' a closed connection waits in the pool for the next request; one left open stays beside it
             Assert.InRange(CInt(New MySqlCommand("SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE DB = 'inventory_hq'", objCnn).ExecuteScalar()), 0, 1)
@@ -24,7 +25,7 @@ Public Class HQTests
 
     <Fact>
     Public Sub WhenHQCantBeReachedThePageSaysSoAndListsNothing()
-        Using objCnn As New MySqlConnection("Server=127.0.0.1;Database=inventory;Uid=inventory;Pwd=inventory")
+        Using objCnn As New MySqlConnection(ShopDatabase)
             objCnn.Open()
             Call New MySqlCommand("UPDATE shopconnection SET DatabaseName = 'no_such_db' WHERE ShopID = 1", objCnn).ExecuteNonQuery()
             Try
