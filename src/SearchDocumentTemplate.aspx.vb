@@ -17,7 +17,7 @@ Partial Class Inventory_SearchDocumentTemplate
     Dim objCnn As New MySqlConnection
     Dim docData As DocumentTemplate_Data
     Dim objInv As POSInventoryPOROModule.POSInventoryPOROModule
-    Dim InvC As CultureInfo = CultureInfo.InvariantCulture
+    Dim invariantCulture As CultureInfo = CultureInfo.InvariantCulture
     Dim ListLangData As New List(Of Language_Data)
     Dim InvId As Integer = 1
     Dim toInvID As Integer = 0
@@ -389,17 +389,17 @@ Partial Class Inventory_SearchDocumentTemplate
 
     Sub ShopInfo()
         Dim ShopsList As New List(Of ClsWebInventory.Shop_Data)
-        Dim ShopsList2 As New List(Of ListInventory_Data)
+        Dim inventoryList As New List(Of ListInventory_Data)
         Dim strMessage As String = ""
-        objInv.ListInventoryName(staffRoleID, DocumentTypeID, ShopsList2, strMessage)
+        objInv.ListInventoryName(staffRoleID, DocumentTypeID, inventoryList, strMessage)
 
-        If ShopsList2.Count > 0 Then
+        If inventoryList.Count > 0 Then
             ddlInv.Items.Clear()
             If ddlInv.Items.Count = 0 Then
-                For r As Integer = 0 To ShopsList2.Count - 1
-                    ddlInv.Items.Insert(r, ShopsList2(r).InventoryName)
+                For r As Integer = 0 To inventoryList.Count - 1
+                    ddlInv.Items.Insert(r, inventoryList(r).InventoryName)
 
-                    ddlInv.Items(r).Value = ShopsList2(r).InventoryID
+                    ddlInv.Items(r).Value = inventoryList(r).InventoryID
                 Next
             End If
         Else
@@ -421,8 +421,8 @@ Partial Class Inventory_SearchDocumentTemplate
     End Sub
 
     Sub ShowReport()
-        Dim checkDataTemplate As Integer = 0
-        Dim ShopsList As New List(Of SearchTemplateResult_Data)
+        Dim alternateRow As Integer = 0
+        Dim templateList As New List(Of SearchTemplateResult_Data)
         Dim FromDate As New Date
         Dim ToDate As New Date
         Dim perPage As Integer = -1
@@ -430,20 +430,20 @@ Partial Class Inventory_SearchDocumentTemplate
         Dim strHtmlForm As String = ""
 
         Dim strSql As String = ""
-        Dim objSql As New StringBuilder
+        Dim objHtml As New StringBuilder
 
         If checkConHQ = False Then
-            If checkDataTemplate = 0 Then
-                objSql.Append("<tr class=""row1"">")
-                checkDataTemplate = 1
+            If alternateRow = 0 Then
+                objHtml.Append("<tr class=""row1"">")
+                alternateRow = 1
             Else
-                objSql.Append("<tr class=""row0"">")
-                checkDataTemplate = 0
+                objHtml.Append("<tr class=""row0"">")
+                alternateRow = 0
             End If
-            objSql.Append("<td style=""text-align:center;"" colspan=""10""></td>")
-            objSql.Append("</tr>")
-            tr1.Text = objSql.ToString()
-            resultRecord.Text = "Found " & ShopsList.Count & "  record(s) "
+            objHtml.Append("<td style=""text-align:center;"" colspan=""10""></td>")
+            objHtml.Append("</tr>")
+            tr1.Text = objHtml.ToString()
+            resultRecord.Text = "Found " & templateList.Count & "  record(s) "
         Else
 
             msgError.Text = ""
@@ -461,7 +461,7 @@ Partial Class Inventory_SearchDocumentTemplate
                 ddlDocumentType.Enabled = False
                 FromDate = Now.Date
                 ToDate = Now.Date
-                ShopsList = objInv.Template_SearchTemplate(DocumentTypeID, FromDate, ToDate, ddlInv.SelectedValue, perPage)
+                templateList = objInv.Template_SearchTemplate(DocumentTypeID, FromDate, ToDate, ddlInv.SelectedValue, perPage)
             Else
                 ' การหา template จากหน้า Template หลัก
                 Try
@@ -478,7 +478,7 @@ Partial Class Inventory_SearchDocumentTemplate
                     ClientScript.RegisterStartupScript(Me.GetType(), "myalert", "alert('!! ตรวจสอบการเลือกวันที่เริ่มต้นและวันที่สิ้นสุดใหม่อีกครั้ง');", True)
                     Exit Sub
                 End Try
-                ShopsList = objInv.Template_SearchTemplate(ddlDocumentType.SelectedValue, FromDate, ToDate, ddlInv.SelectedValue, perPage)
+                templateList = objInv.Template_SearchTemplate(ddlDocumentType.SelectedValue, FromDate, ToDate, ddlInv.SelectedValue, perPage)
             End If
 
             url = System.Web.HttpUtility.UrlEncode(requestFormID) & ".aspx?&Action=" & System.Web.HttpUtility.UrlEncode(Request.QueryString("Action")) & pms_url
@@ -488,61 +488,61 @@ Partial Class Inventory_SearchDocumentTemplate
 
             End If
 
-            If ShopsList.Count > 0 Then
-                For i As Integer = 0 To ShopsList.Count - 1
-                    If ShopsList(i).TemplateCode <> "" Then
-                        If checkDataTemplate = 0 Then
-                            objSql.Append("<tr class=""row1"">")
-                            checkDataTemplate = 1
+            If templateList.Count > 0 Then
+                For i As Integer = 0 To templateList.Count - 1
+                    If templateList(i).TemplateCode <> "" Then
+                        If alternateRow = 0 Then
+                            objHtml.Append("<tr class=""row1"">")
+                            alternateRow = 1
                         Else
-                            objSql.Append("<tr class=""row0"">")
-                            checkDataTemplate = 0
+                            objHtml.Append("<tr class=""row0"">")
+                            alternateRow = 0
                         End If
-                        objSql.Append("<td style=""text-align:center;"">" & i + 1 & "</td>")
+                        objHtml.Append("<td style=""text-align:center;"">" & i + 1 & "</td>")
                         ' depending on action
                         If Request.QueryString("Action") = 5 Then
-                            objSql.Append(" <td style=""text-align:left;""><a href=""" & System.Web.HttpUtility.HtmlAttributeEncode("DocumentTemplate_EditMultiMaterials.aspx?Action=5&requestFormID=" & System.Web.HttpUtility.UrlEncode(requestFormID) & "&DocumentID=" & ShopsList(i).TemplateID & "&DocumentShopID=" & ShopsList(i).TemplateShopID & "&vendorId=" & ShopsList(i).VendorID & "&NewDocFromTemplate=1" & strHtmlForm) & """ target=""_self"">" & System.Web.HttpUtility.HtmlEncode(ShopsList(i).TemplateCode) & "</a></td>")
+                            objHtml.Append(" <td style=""text-align:left;""><a href=""" & System.Web.HttpUtility.HtmlAttributeEncode("DocumentTemplate_EditMultiMaterials.aspx?Action=5&requestFormID=" & System.Web.HttpUtility.UrlEncode(requestFormID) & "&DocumentID=" & templateList(i).TemplateID & "&DocumentShopID=" & templateList(i).TemplateShopID & "&vendorId=" & templateList(i).VendorID & "&NewDocFromTemplate=1" & strHtmlForm) & """ target=""_self"">" & System.Web.HttpUtility.HtmlEncode(templateList(i).TemplateCode) & "</a></td>")
                         Else
-                            objSql.Append(" <td style=""text-align:left;""><a href=""#"" onclick=""javascript:window.parent.opener.document.location.href='" & System.Web.HttpUtility.HtmlAttributeEncode(System.Web.HttpUtility.JavaScriptStringEncode(url & "&DocumentID=" & ShopsList(i).TemplateID & "&DocumentShopID=" & ShopsList(i).TemplateShopID)) & "';window.close();"">" & System.Web.HttpUtility.HtmlEncode(ShopsList(i).TemplateCode) & "</a></td>")
+                            objHtml.Append(" <td style=""text-align:left;""><a href=""#"" onclick=""javascript:window.parent.opener.document.location.href='" & System.Web.HttpUtility.HtmlAttributeEncode(System.Web.HttpUtility.JavaScriptStringEncode(url & "&DocumentID=" & templateList(i).TemplateID & "&DocumentShopID=" & templateList(i).TemplateShopID)) & "';window.close();"">" & System.Web.HttpUtility.HtmlEncode(templateList(i).TemplateCode) & "</a></td>")
                         End If
-                        objSql.Append("<td style=""text-align:left;"">" & System.Web.HttpUtility.HtmlEncode(ShopsList(i).TemplateName) & "</td>")
-                        objSql.Append("<td style=""text-align:center;"">" & ShowStatusName(ShopsList(i).TemplateStatus) & "</td>")
+                        objHtml.Append("<td style=""text-align:left;"">" & System.Web.HttpUtility.HtmlEncode(templateList(i).TemplateName) & "</td>")
+                        objHtml.Append("<td style=""text-align:center;"">" & ShowStatusName(templateList(i).TemplateStatus) & "</td>")
 
                         If DocumentTypeID = 0 Then
-                            objSql.Append(" <td style=""text-align:center;""><a href=""#"" onclick=""javascript:window.open('" & System.Web.HttpUtility.HtmlAttributeEncode(System.Web.HttpUtility.JavaScriptStringEncode("DocumentTemplateApplyToShop.aspx?Action=2&requestFormID=" & System.Web.HttpUtility.UrlEncode(requestFormID) & "&DocumentID=" & ShopsList(i).TemplateID & "&DocumentShopID=" & ShopsList(i).TemplateShopID & strHtmlForm)) & "','_blank','location=1,status=1,scrollbars=1,width=580,height=600')"">" & txtApplyToShop.ToString() & "</a></td>")
+                            objHtml.Append(" <td style=""text-align:center;""><a href=""#"" onclick=""javascript:window.open('" & System.Web.HttpUtility.HtmlAttributeEncode(System.Web.HttpUtility.JavaScriptStringEncode("DocumentTemplateApplyToShop.aspx?Action=2&requestFormID=" & System.Web.HttpUtility.UrlEncode(requestFormID) & "&DocumentID=" & templateList(i).TemplateID & "&DocumentShopID=" & templateList(i).TemplateShopID & strHtmlForm)) & "','_blank','location=1,status=1,scrollbars=1,width=580,height=600')"">" & txtApplyToShop.ToString() & "</a></td>")
                         Else
-                            objSql.Append(" <td style=""text-align:center;""></td>")
+                            objHtml.Append(" <td style=""text-align:center;""></td>")
                         End If
 
-                        objSql.Append(" <td style=""text-align:center;"">" & ShopsList(i).FromDate.ToString("dd/MM/yyyy", InvC) & "</td>")
+                        objHtml.Append(" <td style=""text-align:center;"">" & templateList(i).FromDate.ToString("dd/MM/yyyy", invariantCulture) & "</td>")
 
 
-                        If ShopsList(i).ToDate.Year < 9999 And ShopsList(i).ToDate <> Nothing Then
-                            objSql.Append(" <td style=""text-align:center;"">" & ShopsList(i).ToDate.ToString("dd/MM/yyyy", InvC) & "</td>")
+                        If templateList(i).ToDate.Year < 9999 And templateList(i).ToDate <> Nothing Then
+                            objHtml.Append(" <td style=""text-align:center;"">" & templateList(i).ToDate.ToString("dd/MM/yyyy", invariantCulture) & "</td>")
                         Else
-                            objSql.Append(" <td style=""text-align:center;"">-</td>")
+                            objHtml.Append(" <td style=""text-align:center;"">-</td>")
                         End If
-                        objSql.Append(" <td style=""text-align:left;"">" & System.Web.HttpUtility.HtmlEncode(ShopsList(i).TemplateNote.ToString) & "</td>")
+                        objHtml.Append(" <td style=""text-align:left;"">" & System.Web.HttpUtility.HtmlEncode(templateList(i).TemplateNote.ToString) & "</td>")
 
-                        objSql.Append("</tr>")
+                        objHtml.Append("</tr>")
                     End If
 
                 Next
 
-                tr1.Text = objSql.ToString()
-                resultRecord.Text = "Found " & ShopsList.Count & "  record(s) "
+                tr1.Text = objHtml.ToString()
+                resultRecord.Text = "Found " & templateList.Count & "  record(s) "
             Else
-                If checkDataTemplate = 0 Then
-                    objSql.Append("<tr class=""row1"">")
-                    checkDataTemplate = 1
+                If alternateRow = 0 Then
+                    objHtml.Append("<tr class=""row1"">")
+                    alternateRow = 1
                 Else
-                    objSql.Append("<tr class=""row0"">")
-                    checkDataTemplate = 0
+                    objHtml.Append("<tr class=""row0"">")
+                    alternateRow = 0
                 End If
-                objSql.Append("<td style=""text-align:center;"" colspan=""10""></td>")
-                objSql.Append("</tr>")
-                tr1.Text = objSql.ToString()
-                resultRecord.Text = "Found " & ShopsList.Count & "  record(s) "
+                objHtml.Append("<td style=""text-align:center;"" colspan=""10""></td>")
+                objHtml.Append("</tr>")
+                tr1.Text = objHtml.ToString()
+                resultRecord.Text = "Found " & templateList.Count & "  record(s) "
             End If
         End If
     End Sub
