@@ -53,8 +53,6 @@ Partial Class Inventory_SearchDocumentTemplate
     Protected Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         objCnn = objDB.EstablishConnection()
         Dim strMessage As String = ""
-        Dim strSql As String = ""
-        Dim objSql As New StringBuilder
 
 
         If Request.QueryString("LangID") IsNot Nothing And IsNumeric(Request.QueryString("LangID")) Then langID = Request.QueryString("LangID")
@@ -137,7 +135,7 @@ Partial Class Inventory_SearchDocumentTemplate
                             End If
 
                         Catch ex As Exception
-                            msgError.Text = ex.Message.ToString()
+                            msgError.Text = ex.Message
                             checkConHQ = False
                         End Try
                     End If
@@ -175,7 +173,6 @@ Partial Class Inventory_SearchDocumentTemplate
 
     Sub SetLanguage()
         Try
-            Dim intLangID As Integer = 0
             Dim strFileName As String = "Language02.xml"
             Dim strAppPath As String = Request.PhysicalApplicationPath
 
@@ -426,10 +423,8 @@ Partial Class Inventory_SearchDocumentTemplate
         Dim FromDate As New Date
         Dim ToDate As New Date
         Dim perPage As Integer = -1
-        Dim strTemp As String = ""
         Dim strHtmlForm As String = ""
 
-        Dim strSql As String = ""
         Dim objHtml As New StringBuilder
 
         If checkConHQ = False Then
@@ -553,7 +548,6 @@ Partial Class Inventory_SearchDocumentTemplate
 
     Public Sub LoadAddReduceTypeIntoCombo(ByVal lang_id As Integer)
         ddlAddReduceDocument.Items.Clear()
-        Dim intLangID As Integer = 0
         Dim strFileName As String = "Language02.xml"
         Dim strAppPath As String = Request.PhysicalApplicationPath
         strAppPath &= "\Resources\"
