@@ -1,4 +1,4 @@
-' Job 5: a branch opening a request document reads the templates from HQ
+' A branch opening a request document reads the templates from HQ
 Public Class HQTests
 
     Const BranchRequest As String = "Action=5&RequestFormID=RequestDocument&LangID=2&StaffID=2&StaffRoleID=2&InvenID=2&DocumentTypeID="

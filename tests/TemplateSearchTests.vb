@@ -1,4 +1,4 @@
-' Jobs 1 to 4 of the page on the sample rows of data.sql, and the rules of the search they rest on
+' The page's searches on the sample rows of data.sql, and the rules they rest on
 Public Class TemplateSearchTests
 
     Const MainScreen As String = "DocumentTypeID=0&RequestFormID=DocumentTemplate&LangID=2&StaffID=2&StaffRoleID=2&InvenID=1"
