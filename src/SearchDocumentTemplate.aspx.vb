@@ -555,9 +555,9 @@ Partial Class Inventory_SearchDocumentTemplate
         ListLangData = ListLangInfo(10022, 1, -1, langID, strAppPath)
         ' Document Type ddl
         ddlAddReduceDocument.Items.Insert(0, InventoryUtil.GetLangText(ListLangData, 5, "ใบปรับลดสต๊อก"))
-        ddlAddReduceDocument.Items(0).Value = 2
+        ddlAddReduceDocument.Items(0).Value = AddReduceDocType.ReduceStock
         ddlAddReduceDocument.Items.Insert(1, InventoryUtil.GetLangText(ListLangData, 6, "ใบปรับเพิ่มสต๊อก"))
-        ddlAddReduceDocument.Items(1).Value = 1
+        ddlAddReduceDocument.Items(1).Value = AddReduceDocType.AddStock
     End Sub
 
     Protected Sub ddlAddReduceDocument_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ddlAddReduceDocument.SelectedIndexChanged
